@@ -118,7 +118,7 @@ Public Class HotkeyInfoConverter
 
         Dim valueStr As String
 
-        valueStr = DirectCast(value, String)
+        valueStr = TryCast(value, String)
 
         If valueStr IsNot Nothing Then
 
