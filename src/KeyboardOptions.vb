@@ -187,8 +187,7 @@ Public Class HotkeyInfoConverter
                 Dim sourceObject As HotkeyInfo
 
                 If value Is Nothing Then
-                    Dim sourceValue As New HotkeyInfo
-                    sourceObject = sourceValue
+                    sourceObject = New HotkeyInfo
                 Else
                     sourceObject = CType(value, HotkeyInfo)
                 End If
@@ -223,8 +222,7 @@ Public Class HotkeyInfoConverter
                 Dim sourceObject As HotkeyInfo
 
                 If value Is Nothing Then
-                    Dim sourceValue As New HotkeyInfo
-                    sourceObject = sourceValue
+                    sourceObject = New HotkeyInfo
                 Else
                     sourceObject = CType(value, HotkeyInfo)
                 End If
